@@ -10,6 +10,11 @@ public class AppManagerCommandTests
 {
     private static readonly string OutputFolder = AppDomain.CurrentDomain.BaseDirectory;
 
+    private static string NewFolder()
+    {
+        return Directory.CreateDirectory(Path.Combine(Path.GetTempPath(), Guid.NewGuid().ToString())).FullName;
+    }
+
     // Runs the typed command in the host, as a user would, and returns what the host's process printed.
     private static string RunAppManager(string plugin, string productId)
     {
@@ -20,7 +25,7 @@ public class AppManagerCommandTests
             RedirectStandardOutput = true,
         };
         start.EnvironmentVariables["MONO_IOMAP"] = "all";
-        start.EnvironmentVariables["MONO_REGISTRY_PATH"] = Directory.CreateDirectory(Path.Combine(Path.GetTempPath(), Guid.NewGuid().ToString())).FullName;
+        start.EnvironmentVariables["MONO_REGISTRY_PATH"] = NewFolder();
         start.EnvironmentVariables["LANG"] = "de_DE.UTF-8";
         using (Process host = Process.Start(start))
         {
@@ -69,8 +74,7 @@ public class AppManagerCommandTests
     [Fact]
     public void WithoutAppManagerBesideThePluginNothingStarts()
     {
-        string folder = Directory.CreateDirectory(Path.Combine(Path.GetTempPath(), Guid.NewGuid().ToString())).FullName;
-        string plugin = Path.Combine(folder, "AppManagerPlugin.dll");
+        string plugin = Path.Combine(NewFolder(), "AppManagerPlugin.dll");
         File.Copy(Path.Combine(OutputFolder, "AppManagerPlugin.dll"), plugin);
 
         Assert.Equal("", RunAppManager(plugin, "ZZ04"));
