@@ -153,7 +153,10 @@ namespace Autodesk.AutoCADApps.AppManagerPlugin
                 string cmdLine = prodCode + " /L " + langCode + " /V " + verNum;
                 proc.StartInfo.Arguments = cmdLine;
 
-                proc.Start();
+                using (proc)
+                {
+                    proc.Start();
+                }
             }
             catch
             { }
