@@ -71,12 +71,26 @@ public class AppManagerCommandTests
             RunAppManager(Path.Combine(OutputFolder, "AppManagerPlugin.dll"), productId));
     }
 
-    [Fact]
-    public void WithoutAppManagerBesideThePluginNothingStarts()
+    // A copy of the plug-in in a folder of its own, without AppManager.exe beside it.
+    private static string PluginAlone()
     {
         string plugin = Path.Combine(NewFolder(), "AppManagerPlugin.dll");
         File.Copy(Path.Combine(OutputFolder, "AppManagerPlugin.dll"), plugin);
+        return plugin;
+    }
 
-        Assert.Equal("", RunAppManager(plugin, "ZZ04"));
+    [Fact]
+    public void WithoutAppManagerBesideThePluginNothingStarts()
+    {
+        Assert.Equal("", RunAppManager(PluginAlone(), "ZZ04"));
+    }
+
+    [Fact]
+    public void AnAppManagerThatCannotStartIsReportedOnTheCommandLine()
+    {
+        string plugin = PluginAlone();
+        File.WriteAllText(Path.Combine(Path.GetDirectoryName(plugin), "AppManager.exe"), "not a program");
+
+        Assert.NotEqual("", RunAppManager(plugin, "ZZ04"));
     }
 }

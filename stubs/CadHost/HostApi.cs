@@ -32,6 +32,18 @@ namespace Autodesk.AutoCAD.ApplicationServices
     public static class Application
     {
         public static Version Version { get; } = new Version(25, 1);
+
+        public static DocumentCollection DocumentManager { get; } = new DocumentCollection();
+    }
+
+    public class DocumentCollection
+    {
+        public Document MdiActiveDocument { get; } = new Document();
+    }
+
+    public class Document
+    {
+        public EditorInput.Editor Editor { get; } = new EditorInput.Editor();
     }
 }
 
@@ -49,5 +61,10 @@ namespace Autodesk.AutoCAD.EditorInput
 {
     public class Editor
     {
+        // The host's command line: here the host's standard output.
+        public void WriteMessage(string message)
+        {
+            Console.Write(message);
+        }
     }
 }

@@ -158,8 +158,10 @@ namespace Autodesk.AutoCADApps.AppManagerPlugin
                     proc.Start();
                 }
             }
-            catch
-            { }
+            catch (System.Exception ex)
+            {
+                Application.DocumentManager.MdiActiveDocument.Editor.WriteMessage("\n" + ex.Message);
+            }
         }
 
         public void Terminate()
