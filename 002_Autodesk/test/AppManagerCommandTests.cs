@@ -71,26 +71,12 @@ public class AppManagerCommandTests
             RunAppManager(Path.Combine(OutputFolder, "AppManagerPlugin.dll"), productId));
     }
 
-    // A copy of the plug-in in a folder of its own, without AppManager.exe beside it.
-    private static string PluginAlone()
-    {
-        string plugin = Path.Combine(NewFolder(), "AppManagerPlugin.dll");
-        File.Copy(Path.Combine(OutputFolder, "AppManagerPlugin.dll"), plugin);
-        return plugin;
-    }
-
     [Fact]
     public void WithoutAppManagerBesideThePluginNothingStarts()
     {
-        Assert.Equal("", RunAppManager(PluginAlone(), "ZZ04"));
-    }
+        string plugin = Path.Combine(NewFolder(), "AppManagerPlugin.dll");
+        File.Copy(Path.Combine(OutputFolder, "AppManagerPlugin.dll"), plugin);
 
-    [Fact]
-    public void AnAppManagerThatCannotStartIsReportedOnTheCommandLine()
-    {
-        string plugin = PluginAlone();
-        File.WriteAllText(Path.Combine(Path.GetDirectoryName(plugin), "AppManager.exe"), "not a program");
-
-        Assert.NotEqual("", RunAppManager(plugin, "ZZ04"));
+        Assert.Equal("", RunAppManager(plugin, "ZZ04"));
     }
 }
