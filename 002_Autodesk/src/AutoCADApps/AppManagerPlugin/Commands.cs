@@ -107,12 +107,12 @@ namespace Autodesk.AutoCADApps.AppManagerPlugin
                     return result;
                 }
 
-                string productkeyPathValue = strValue.Substring(2, 2);
+                string productCode = strValue.Substring(2, 2);
 
                 for (short i = 0; i < gProductCount; i++)
                 {
                     if ((null != gProducts[i].abbreviatedName) &&
-                        productkeyPathValue.Equals(gProducts[i].code))
+                        productCode.Equals(gProducts[i].code))
                     {
                         abbrName = gProducts[i].abbreviatedName;
                         break;
