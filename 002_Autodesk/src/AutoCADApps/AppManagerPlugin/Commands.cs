@@ -67,14 +67,14 @@ namespace Autodesk.AutoCADApps.AppManagerPlugin
             string langCode = Thread.CurrentThread.CurrentUICulture.LCID.ToString();
 
             // gets PLATFORM_Name
-            string prodCode;
-            prodCode = platformName();
+            string prodName;
+            prodName = platformName();
 
             // gets PLATFORM_VERSION
             string verNum;
             verNum = Application.Version.Major.ToString() + "." + Application.Version.Minor.ToString(); 
 
-            StartAppManager(langCode, prodCode, verNum);
+            StartAppManager(langCode, prodName, verNum);
         }
 
         // IExtensionApplication interface methods
@@ -132,7 +132,7 @@ namespace Autodesk.AutoCADApps.AppManagerPlugin
             return mProductName;
         }
 
-        private static void StartAppManager(string langCode, string prodCode, string verNum)
+        private static void StartAppManager(string langCode, string prodName, string verNum)
         {
             try
             {
@@ -150,7 +150,7 @@ namespace Autodesk.AutoCADApps.AppManagerPlugin
                     };
 
                 // Set up command line arguments for AppManager
-                string cmdLine = prodCode + " /L " + langCode + " /V " + verNum;
+                string cmdLine = prodName + " /L " + langCode + " /V " + verNum;
                 proc.StartInfo.Arguments = cmdLine;
 
                 using (proc)
